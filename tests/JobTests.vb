@@ -1,0 +1,148 @@
+Imports System.IO
+Imports Xunit.Abstractions
+Imports Xunit.Sdk
+
+''' <summary>
+''' One test a job of ../shared/JOBS.md, through the program's own main form. They run in the order
+''' of their names, so that Exit comes last.
+''' </summary>
+<TestCaseOrderer("GJ_PSSG_Utility.Tests.ByNameOrderer", "GJPSSGUtility.Tests")>
+Public Class JobTests
+
+    <Fact>
+    Public Sub Job01_StartShowsTheWelcomeAndReopensTheLastFile()
+        Run(Sub(f)
+                Assert.Equal({"Welcome", "Information", "Sections", "Textures"}, f.tabMain.TabPages.Cast(Of TabPage)().Select(Function(p) p.Text))
+                Assert.NotNull(f.BackgroundImage)
+                Assert.StartsWith("Click 'Browse...'", f.Label5.Text)
+                Assert.Equal(FirstFile, f.txtPath.Text)
+                Assert.Equal("The PSSG file was successfully loaded.", f.lblStatus.Text)
+            End Sub)
+        Assert.Equal(GridFolder, GJ_PSSG_Utility.My.MySettings.Default.GridGamePath)
+        Assert.Equal("", GJ_PSSG_Utility.My.MySettings.Default.DirtGamePath)
+    End Sub
+
+    <Fact>
+    Public Sub Job02_OpenFillsTheListsAndNamesTheGame()
+        Assert.Empty(Open(CopyOf("grid.pssg")))
+        Run(Sub(f)
+                Assert.Equal({"car_body.tga", "car_wheel.tga"}, f.lstTextureList.Items.Cast(Of String)())
+                Assert.Equal(5, f.lstAllSections.Items.Count)
+                Assert.Equal({"pssgdatabase", "library", "texture", "textureimageblock", "textureimageblockdata", "texture", "textureimageblock", "textureimageblockdata"},
+                             f.lstUsedSections.Items.Cast(Of Object)().Select(Function(o) o.ToString()))
+                Assert.Equal("Game: GRID", f.lblGame.Text)
+            End Sub)
+        Assert.Empty(Open(CopyOf("dirt.pssg")))
+        Run(Sub(f)
+                Assert.Equal("Game: DiRT", f.lblGame.Text)
+                Assert.Equal(2, f.lstTextureList.Items.Count)
+            End Sub)
+        Dim strDamaged As String = CopyOf("grid.pssg")
+        File.WriteAllBytes(strDamaged, File.ReadAllBytes(strDamaged).Take(300).ToArray())
+        Assert.Equal({"Unable to read this PSSG file."}, Open(strDamaged))
+    End Sub
+
+    <Fact>
+    Public Sub Job03_SectionsListTheSubSectionsOfTheSelectedSection()
+        Open(CopyOf("grid.pssg"))
+        Run(Sub(f)
+                f.lstUsedSections.SelectedIndex = 2
+                Dim colNames = f.grdData.Rows.Cast(Of DataGridViewRow)().Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(0).Value)).ToList()
+                Assert.Equal(g_objFormat.Sections("texture").GetSubHeadingsCollection.Count, colNames.Count)
+                Assert.Contains("width", colNames)
+                Assert.Contains("numbermipmaplevels", colNames)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job04_ExtractWritesADdsFilePerTextureAndTheOriginal()
+        Dim strFile As String = CopyOf("grid.pssg")
+        Open(strFile)
+        Assert.Equal({"PSSG File has been extracted."}, Run(Sub(f) f.btnExtract.PerformClick()))
+        Dim bytDDS As Byte() = File.ReadAllBytes(Path.Combine(FilesFolder(strFile), "car_body.dds"))
+        Assert.Equal(128 + 64 * 32 \ 2, bytDDS.Length)
+        Assert.Equal("DDS ", Text.Encoding.ASCII.GetString(bytDDS, 0, 4))
+        Assert.Equal(32, BitConverter.ToInt32(bytDDS, 12))
+        Assert.Equal(64, BitConverter.ToInt32(bytDDS, 16))
+        Assert.Equal(1, BitConverter.ToInt32(bytDDS, 28))
+        Assert.Equal("DXT1", Text.Encoding.ASCII.GetString(bytDDS, 84, 4))
+        Assert.True(File.Exists(Path.Combine(FilesFolder(strFile), "car_wheel.dds")))
+        Assert.Equal(File.ReadAllBytes(strFile), File.ReadAllBytes(Path.Combine(FilesFolder(strFile), "grid.pssg_orig")))
+        Assert.Equal({"No PSSG File has been selected yet."}, Run(Sub(f)
+                                                                     f.txtPath.Text = ""
+                                                                     f.btnExtract.PerformClick()
+                                                                 End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub Job05_ImportOfTheUnchangedFilesGivesTheSameFile()
+        Dim strFile As String = CopyOf("grid.pssg")
+        Open(strFile)
+        Run(Sub(f) f.btnExtract.PerformClick())
+        Assert.Equal({"PSSG File has been updated."}, Run(Sub(f) f.btnImport.PerformClick()))
+        Assert.Equal(File.ReadAllBytes(Path.Combine(DataFolder, "grid.pssg")), File.ReadAllBytes(strFile))
+    End Sub
+
+    <Fact>
+    Public Sub Job06_RestoreCopiesTheOriginalBack()
+        Dim strFile As String = CopyOf("grid.pssg")
+        Open(strFile)
+        Run(Sub(f) f.btnExtract.PerformClick())
+        File.WriteAllBytes(strFile, New Byte() {1, 2, 3})
+        Assert.Equal({"PSSG File was restored."}, Run(Sub(f) f.btnRestore.PerformClick()))
+        Assert.Equal(File.ReadAllBytes(Path.Combine(DataFolder, "grid.pssg")), File.ReadAllBytes(strFile))
+        Run(Sub(f) Assert.Equal(2, f.lstTextureList.Items.Count))
+    End Sub
+
+    <Fact>
+    Public Sub Job11_SettingsStoresOnOKAndKeepsOnCancel()
+        Dim strFolder As String = NewFolder()
+        Run(Sub(f) f.SettingsToolStripMenuItem.PerformClick(),
+            Sub(d)
+                Dim frmSet As frmSettings = d
+                Assert.Equal(GridFolder, frmSet.txtGridPath.Text)
+                frmSet.txtDirtPath.Text = strFolder
+                frmSet.btnOK.PerformClick()
+            End Sub)
+        Assert.Equal(strFolder, GJ_PSSG_Utility.My.MySettings.Default.DirtGamePath)
+        Run(Sub(f) f.SettingsToolStripMenuItem.PerformClick(),
+            Sub(d)
+                Dim frmSet As frmSettings = d
+                frmSet.txtDirtPath.Text = "elsewhere"
+                frmSet.btnCancel.PerformClick()
+            End Sub)
+        Assert.Equal(strFolder, GJ_PSSG_Utility.My.MySettings.Default.DirtGamePath)
+    End Sub
+
+    <Fact>
+    Public Sub Job13_AboutShowsTheTitleAndVersion()
+        Dim strTitle As String = Nothing
+        Run(Sub(f) f.AboutToolStripMenuItem.PerformClick(),
+            Sub(d)
+                Dim frmAb As frmAbout = d
+                strTitle = frmAb.lblTitle.Text & " " & frmAb.lblVersion.Text
+                frmAb.btnOK.PerformClick()
+            End Sub)
+        Assert.Equal("PSSG Utility Version 1.0.0.0", strTitle)
+    End Sub
+
+    <Fact>
+    Public Sub Job15_ExitClosesTheProgramAndSavesTheSettings()
+        Run(Sub(f)
+                GJ_PSSG_Utility.My.MySettings.Default.ImportPlayGame = True
+                f.ExitToolStripMenuItem.PerformClick()
+            End Sub)
+        WaitForExit()
+        GJ_PSSG_Utility.My.MySettings.Default.Reload()
+        Assert.True(GJ_PSSG_Utility.My.MySettings.Default.ImportPlayGame)
+    End Sub
+End Class
+
+''' <summary>Runs a class's tests in the order of their names.</summary>
+Public Class ByNameOrderer
+    Implements ITestCaseOrderer
+
+    Public Function OrderTestCases(Of TTestCase As ITestCase)(ByVal testCases As IEnumerable(Of TTestCase)) As IEnumerable(Of TTestCase) Implements ITestCaseOrderer.OrderTestCases
+        Return testCases.OrderBy(Function(t) t.TestMethod.Method.Name)
+    End Function
+End Class
