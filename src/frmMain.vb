@@ -137,8 +137,8 @@ Public Class frmMain
                 g_bytDDSFile = My.Computer.FileSystem.ReadAllBytes(GetPSSGFilesFolderPath() & strPath)
                 Dim intOrigSize As Integer = objPSSG.GetValueFromCollection(intNewDataSize, "textureimageblock", "size", "value")
                 If g_bytDDSFile.Length - 128 > intOrigSize Then
-                    intOrigSize = g_bytDDSFile.Length - 129
-                    ReDim bytBack(intOrigSize)
+                    intOrigSize = g_bytDDSFile.Length - 128
+                    ReDim bytBack(intOrigSize - 1)
                 Else
                     ReDim bytBack(intOrigSize - 1)
                 End If

@@ -84,6 +84,21 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Job05_ImportOfALargerTextureGivesAFileThatOpensAgain()
+        Dim strFile As String = CopyOf("grid.pssg")
+        Dim strDDS As String = Path.Combine(FilesFolder(strFile), "car_body.dds")
+        Open(strFile)
+        Run(Sub(f) f.btnExtract.PerformClick())
+        Dim bytLarger As Byte() = File.ReadAllBytes(strDDS).Take(128).Concat(Enumerable.Range(0, 2048).Select(Function(i) CByte(i Mod 251))).ToArray()
+        File.WriteAllBytes(strDDS, bytLarger)
+        Assert.Equal({"PSSG File has been updated."}, Run(Sub(f) f.btnImport.PerformClick()))
+        Assert.Empty(Open(strFile))
+        File.Delete(strDDS)
+        Run(Sub(f) f.btnExtract.PerformClick())
+        Assert.Equal(bytLarger.Skip(128), File.ReadAllBytes(strDDS).Skip(128))
+    End Sub
+
+    <Fact>
     Public Sub Job06_RestoreCopiesTheOriginalBack()
         Dim strFile As String = CopyOf("grid.pssg")
         Open(strFile)
