@@ -6,35 +6,35 @@ Public Class freeImage
     Implements IDisposable
 
     ''' <summary>
-    ''' Bitmap handles are passed as 32-bit Integer, so these declarations match FreeImage.dll only
-    ''' when the process runs as 32-bit.
+    ''' Bitmap handles are passed as IntPtr, so these declarations match FreeImage.dll in a 32-bit
+    ''' and a 64-bit process.
     ''' </summary>
     Private Declare Function FreeImage_Load Lib "FreeImage.dll" (ByVal format As FIF, _
                                                                  ByVal filename As String, _
-                                                                 ByVal flags As Integer) As Integer
+                                                                 ByVal flags As Integer) As IntPtr
 
-    Public Declare Sub FreeImage_Unload Lib "FreeImage.dll" (ByVal dib As Integer)
+    Public Declare Sub FreeImage_Unload Lib "FreeImage.dll" (ByVal dib As IntPtr)
 
     Private Declare Function FreeImage_LoadFromMemory Lib "FreeImage.dll" (ByVal format As FIF, _
                                                                            ByVal stream As IntPtr, _
-                                                                           ByVal flags As Integer) As Integer
+                                                                           ByVal flags As Integer) As IntPtr
 
     Private Declare Function FreeImage_OpenMemory Lib "FreeImage.dll" (ByVal data As IntPtr, _
                                                                       ByVal size As Integer) As IntPtr
 
     Private Declare Sub FreeImage_CloseMemory Lib "FreeImage.dll" (ByVal stream As IntPtr)
 
-    Private Declare Function FreeImage_GetWidth Lib "FreeImage.dll" (ByVal dib As Integer) As UInteger
+    Private Declare Function FreeImage_GetWidth Lib "FreeImage.dll" (ByVal dib As IntPtr) As UInteger
 
-    Private Declare Function FreeImage_GetHeight Lib "FreeImage.dll" (ByVal dib As Integer) As UInteger
+    Private Declare Function FreeImage_GetHeight Lib "FreeImage.dll" (ByVal dib As IntPtr) As UInteger
 
-    Private Declare Function FreeImage_GetBits Lib "FreeImage.dll" (ByVal dib As Integer) As IntPtr
+    Private Declare Function FreeImage_GetBits Lib "FreeImage.dll" (ByVal dib As IntPtr) As IntPtr
 
-    Private Declare Function FreeImage_GetInfo Lib "FreeImage.dll" (ByVal dib As Integer) As IntPtr
+    Private Declare Function FreeImage_GetInfo Lib "FreeImage.dll" (ByVal dib As IntPtr) As IntPtr
 
     Private Declare Function FreeImage_GetFIFFromFilename Lib "FreeImage.dll" (ByVal filename As String) As FIF
 
-    Private Declare Function SetDIBitsToDevice Lib "gdi32.dll" (ByVal hdc As Integer, _
+    Private Declare Function SetDIBitsToDevice Lib "gdi32.dll" (ByVal hdc As IntPtr, _
                                                                 ByVal x As Integer, _
                                                                 ByVal y As Integer, _
                                                                 ByVal dx As Integer, _
@@ -93,7 +93,7 @@ Public Class freeImage
     ''' <summary>
     ''' Holds whatever the load call returned; FreeImage returns 0 when loading fails.
     ''' </summary>
-    Private cFIBImage As Integer
+    Private cFIBImage As IntPtr
     ''' <summary>
     ''' IntPtr.Zero for images loaded from a file; Dispose closes the stream only when it is set.
     ''' </summary>
@@ -140,7 +140,7 @@ Public Class freeImage
 
             ' GDI reads the row order from the DIB header, so bottom-up FreeImage rows come out
             ' upright.
-            Dim i As Integer = SetDIBitsToDevice(hdc.ToInt32, _
+            Dim i As Integer = SetDIBitsToDevice(hdc, _
                                                  0, _
                                                  0, _
                                                  Bitmap1.Width, _
@@ -182,7 +182,7 @@ Public Class freeImage
             Throw New Exception("That file format is unknown.")
         End If
 
-        Dim lDIB As Integer = FreeImage_Load(lFIF, iFileName, 0)
+        Dim lDIB As IntPtr = FreeImage_Load(lFIF, iFileName, 0)
 
         Dim lOutput As New freeImage
         lOutput.cIPrStream = IntPtr.Zero
@@ -221,7 +221,7 @@ Public Class freeImage
 
         Dim lIPRStream As IntPtr = FreeImage_OpenMemory(lBytePtr, lData.Length)
 
-        Dim lDIB As Integer = FreeImage_LoadFromMemory(lFIF, lIPRStream, 0)
+        Dim lDIB As IntPtr = FreeImage_LoadFromMemory(lFIF, lIPRStream, 0)
 
         Dim lOutput As New freeImage
         ' Kept so Dispose can close the stream.

@@ -1,3 +1,4 @@
+Imports System.Drawing
 Imports System.IO
 Imports Xunit.Abstractions
 Imports Xunit.Sdk
@@ -61,11 +62,11 @@ Public Class JobTests
         Assert.Equal({"PSSG File has been extracted."}, Run(Sub(f) f.btnExtract.PerformClick()))
         Dim bytDDS As Byte() = File.ReadAllBytes(Path.Combine(FilesFolder(strFile), "car_body.dds"))
         Assert.Equal(128 + 64 * 32 \ 2, bytDDS.Length)
-        Assert.Equal("DDS ", Text.Encoding.ASCII.GetString(bytDDS, 0, 4))
+        Assert.Equal("DDS ", System.Text.Encoding.ASCII.GetString(bytDDS, 0, 4))
         Assert.Equal(32, BitConverter.ToInt32(bytDDS, 12))
         Assert.Equal(64, BitConverter.ToInt32(bytDDS, 16))
         Assert.Equal(1, BitConverter.ToInt32(bytDDS, 28))
-        Assert.Equal("DXT1", Text.Encoding.ASCII.GetString(bytDDS, 84, 4))
+        Assert.Equal("DXT1", System.Text.Encoding.ASCII.GetString(bytDDS, 84, 4))
         Assert.True(File.Exists(Path.Combine(FilesFolder(strFile), "car_wheel.dds")))
         Assert.Equal(File.ReadAllBytes(strFile), File.ReadAllBytes(Path.Combine(FilesFolder(strFile), "grid.pssg_orig")))
         Assert.Equal({"No PSSG File has been selected yet."}, Run(Sub(f)
@@ -107,6 +108,36 @@ Public Class JobTests
         Assert.Equal({"PSSG File was restored."}, Run(Sub(f) f.btnRestore.PerformClick()))
         Assert.Equal(File.ReadAllBytes(Path.Combine(DataFolder, "grid.pssg")), File.ReadAllBytes(strFile))
         Run(Sub(f) Assert.Equal(2, f.lstTextureList.Items.Count))
+    End Sub
+
+    <Fact>
+    Public Sub Job07_PreviewShowsTheExtractedTexture()
+        Open(CopyOf("grid.pssg"))
+        Assert.Equal({"You will need to extract the files first before you can preview"}, Run(Sub(f) f.lstTextureList.SelectedIndex = 0))
+        Run(Sub(f)
+                f.btnExtract.PerformClick()
+                f.lstTextureList.SelectedIndex = -1
+                f.lstTextureList.SelectedIndex = 0
+                Dim bmpPreview As Bitmap = f.picDDS.Image
+                Assert.Equal(New Size(64, 32), bmpPreview.Size)
+                Assert.Equal(Color.FromArgb(255, 0, 0).ToArgb(), bmpPreview.GetPixel(10, 20).ToArgb())
+                Assert.Equal(Color.Black.ToArgb(), bmpPreview.GetPixel(50, 20).ToArgb())
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Job08_ClickOnThePreviewOpensThePictureWindow()
+        Open(CopyOf("grid.pssg"))
+        Run(Sub(f)
+                f.btnExtract.PerformClick()
+                f.lstTextureList.SelectedIndex = 1
+                GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.picDDS, {EventArgs.Empty})
+                Dim frmPic As frmPicture = Application.OpenForms.OfType(Of frmPicture)().Single()
+                Assert.Equal("PSSG Utility - Picture - car_wheel.dds", frmPic.Text)
+                Assert.Equal(New Size(32, 32), frmPic.picPicture.Image.Size)
+                Assert.Equal(Color.FromArgb(0, 0, 255).ToArgb(), CType(frmPic.picPicture.Image, Bitmap).GetPixel(5, 5).ToArgb())
+                frmPic.Close()
+            End Sub)
     End Sub
 
     <Fact>
