@@ -409,7 +409,7 @@ Public Class frmMain
     End Sub
 
     Private Sub lnkVelvoLin_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lnkVelvoLin.LinkClicked
-        Process.Start("http://www.velvolin.example")
+        Call OpenInShell("http://www.velvolin.example")
     End Sub
 
     Private Sub lstUsedSections_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstUsedSections.SelectedIndexChanged
@@ -448,7 +448,7 @@ Public Class frmMain
         End If
 
         If My.Computer.FileSystem.DirectoryExists(GetPSSGFilesFolderPath) = True Then
-            Process.Start(GetPSSGFilesFolderPath)
+            Call OpenInShell(GetPSSGFilesFolderPath)
         Else
             MsgBox("Unable to find the PSSG Files Folder, have you Extracted?", MsgBoxStyle.Exclamation)
         End If

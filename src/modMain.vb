@@ -89,6 +89,18 @@ Module modMain
         Return bytData
     End Function
 
+    ''' <summary>
+    ''' Opens a folder or an address as the desktop does. Mono's Process.Start on Linux never hands
+    ''' them on to the desktop's opener, so there xdg-open is started by name.
+    ''' </summary>
+    Public Sub OpenInShell(ByVal p_strTarget As String)
+        Try
+            Process.Start(p_strTarget)
+        Catch ex As System.ComponentModel.Win32Exception
+            Process.Start("xdg-open", """" & p_strTarget.Replace("\", "/") & """")
+        End Try
+    End Sub
+
     Private Function GetRegistryKeyValue(ByVal p_strSection As String, ByVal p_strKey As String, ByVal p_strDefault As String) As String
         Try
             Return My.Computer.Registry.GetValue( _

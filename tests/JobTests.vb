@@ -141,6 +141,45 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Job09_ViewFilesHandsTheFolderOnOnceExtracted()
+        Open(CopyOf("grid.pssg"))
+        Assert.Equal({"Unable to find the PSSG Files Folder, have you Extracted?"}, Run(Sub(f) f.btnPSSGFilesFolder.PerformClick()))
+        Assert.Empty(Run(Sub(f)
+                             f.btnExtract.PerformClick()
+                             f.btnPSSGFilesFolder.PerformClick()
+                         End Sub).Skip(1))
+    End Sub
+
+    <Fact>
+    Public Sub Job10_PlayGameStartsTheGameOrRaisesTheRunningOne()
+        Open(CopyOf("dirt.pssg"))
+        Assert.Equal({"Unable to play the game due to the Dirt game path not being specified."}, Run(Sub(f)
+                                                                                                      GJ_PSSG_Utility.My.MySettings.Default.DirtGamePath = ""
+                                                                                                      f.btnPlayGame.PerformClick()
+                                                                                                  End Sub))
+        Open(CopyOf("grid.pssg"))
+        Try
+            Assert.Empty(Run(Sub(f) f.btnPlayGame.PerformClick()))
+            Dim objGame As Process = Nothing
+            For intTry As Integer = 1 To 100
+                objGame = Process.GetProcessesByName("GRID").SingleOrDefault()
+                If objGame IsNot Nothing Then Exit For
+                Threading.Thread.Sleep(50)
+            Next
+            Assert.Equal(ProcessPriorityClass.High, objGame.PriorityClass)
+            objGame.PriorityClass = ProcessPriorityClass.Normal
+            Assert.Empty(Run(Sub(f) f.btnPlayGame.PerformClick()))
+            Assert.Equal(objGame.Id, Process.GetProcessesByName("GRID").Single().Id)
+            objGame.Refresh()
+            Assert.Equal(ProcessPriorityClass.High, objGame.PriorityClass)
+        Finally
+            For Each objGame As Process In Process.GetProcessesByName("GRID")
+                objGame.Kill()
+            Next
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job11_SettingsStoresOnOKAndKeepsOnCancel()
         Dim strFolder As String = NewFolder()
         Run(Sub(f) f.SettingsToolStripMenuItem.PerformClick(),
@@ -158,6 +197,30 @@ Public Class JobTests
                 frmSet.btnCancel.PerformClick()
             End Sub)
         Assert.Equal(strFolder, GJ_PSSG_Utility.My.MySettings.Default.DirtGamePath)
+    End Sub
+
+    <Fact>
+    Public Sub Job12_AutoImportImportsAChangedDdsFile()
+        Dim strFile As String = CopyOf("grid.pssg")
+        Dim strDDS As String = Path.Combine(FilesFolder(strFile), "car_body.dds")
+        Open(strFile)
+        Run(Sub(f)
+                GJ_PSSG_Utility.My.MySettings.Default.AutoImport = True
+                f.btnExtract.PerformClick()
+            End Sub)
+        Dim bytDDS As Byte() = File.ReadAllBytes(strDDS)
+        bytDDS(130) = &H1F
+        File.WriteAllBytes(strDDS, bytDDS)
+        Dim colMessages As List(Of String) = Run(Sub(f)
+                                                     Dim datEnd As Date = Now.AddSeconds(20)
+                                                     Do While File.ReadAllBytes(strFile).SequenceEqual(File.ReadAllBytes(Path.Combine(DataFolder, "grid.pssg"))) AndAlso Now < datEnd
+                                                         Application.DoEvents()
+                                                         Threading.Thread.Sleep(50)
+                                                     Loop
+                                                     GJ_PSSG_Utility.My.MySettings.Default.AutoImport = False
+                                                 End Sub)
+        Assert.Equal({"PSSG File has been updated."}, colMessages)
+        Assert.Contains(BitConverter.ToString(bytDDS, 128), BitConverter.ToString(File.ReadAllBytes(strFile)))
     End Sub
 
     <Fact>

@@ -12,7 +12,7 @@ Imports System.Threading
 Friend Module TheProgram
     Public ReadOnly DataFolder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data")
     Public ReadOnly GridInstallKey As String = "HKEY_LOCAL_MACHINE\Software\Microsoft\Windows\CurrentVersion\Uninstall\{5A0B7BA5-4682-4273-81C2-69B17E649103}"
-    Public ReadOnly GridFolder As String = NewFolder()
+    Public ReadOnly GridFolder As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "games", "grid"))
     Public ReadOnly FirstFile As String = CopyOf("grid.pssg")
     Private m_frmMain As frmMain
     Private m_objThread As Thread
