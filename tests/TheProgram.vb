@@ -15,6 +15,7 @@ Friend Module TheProgram
     Public ReadOnly GridFolder As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "games", "grid"))
     Public ReadOnly FirstFile As String = CopyOf("grid.pssg")
     Private m_frmMain As frmMain
+    Private ReadOnly m_objShown As New ManualResetEvent(False)
     Private m_objThread As Thread
 
     ''' <summary>The main form, after a first start: no game folders set, the last file set.</summary>
@@ -25,11 +26,7 @@ Friend Module TheProgram
                 m_objThread.SetApartmentState(ApartmentState.STA)
                 m_objThread.IsBackground = True
                 m_objThread.Start()
-                Do While m_frmMain Is Nothing OrElse Not m_frmMain.IsHandleCreated
-                    Thread.Sleep(50)
-                    m_frmMain = Application.OpenForms.OfType(Of frmMain)().FirstOrDefault()
-                Loop
-                m_frmMain.Invoke(New Action(Sub() Application.DoEvents()))
+                m_objShown.WaitOne()
             End If
             Return m_frmMain
         End Get
@@ -49,6 +46,9 @@ Friend Module TheProgram
             .ImportPlayGame = False
             .LastPSSGFile = FirstFile
         End With
+        ' The main form is the default instance that OnCreateMainForm takes; Shown comes after Load.
+        m_frmMain = GJ_PSSG_Utility.My.MyProject.Forms.frmMain
+        AddHandler m_frmMain.Shown, Sub() m_objShown.Set()
         GJ_PSSG_Utility.My.Application.Run(New String() {})
     End Sub
 
