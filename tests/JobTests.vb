@@ -100,6 +100,22 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Job05_ImportOfASmallerTextureKeepsTheOriginalSizeZeroPadded()
+        Dim strFile As String = CopyOf("grid.pssg")
+        Dim strDDS As String = Path.Combine(FilesFolder(strFile), "car_body.dds")
+        Open(strFile)
+        Run(Sub(f) f.btnExtract.PerformClick())
+        Dim bytSmaller As Byte() = File.ReadAllBytes(strDDS).Take(128).Concat(Enumerable.Repeat(CByte(&H5A), 512)).ToArray()
+        File.WriteAllBytes(strDDS, bytSmaller)
+        Run(Sub(f) f.btnImport.PerformClick())
+        Assert.Equal(New FileInfo(Path.Combine(DataFolder, "grid.pssg")).Length, New FileInfo(strFile).Length)
+        Open(strFile)
+        File.Delete(strDDS)
+        Run(Sub(f) f.btnExtract.PerformClick())
+        Assert.Equal(bytSmaller.Skip(128).Concat(New Byte(511) {}), File.ReadAllBytes(strDDS).Skip(128))
+    End Sub
+
+    <Fact>
     Public Sub Job06_RestoreCopiesTheOriginalBack()
         Dim strFile As String = CopyOf("grid.pssg")
         Open(strFile)
@@ -108,6 +124,8 @@ Public Class JobTests
         Assert.Equal({"PSSG File was restored."}, Run(Sub(f) f.btnRestore.PerformClick()))
         Assert.Equal(File.ReadAllBytes(Path.Combine(DataFolder, "grid.pssg")), File.ReadAllBytes(strFile))
         Run(Sub(f) Assert.Equal(2, f.lstTextureList.Items.Count))
+        File.Delete(Path.Combine(FilesFolder(strFile), "grid.pssg_orig"))
+        Assert.Equal({"Unable to restore the original PSSG File as it was missing."}, Run(Sub(f) f.btnRestore.PerformClick()))
     End Sub
 
     <Fact>
@@ -172,6 +190,15 @@ Public Class JobTests
             Assert.Equal(objGame.Id, Process.GetProcessesByName("GRID").Single().Id)
             objGame.Refresh()
             Assert.Equal(ProcessPriorityClass.High, objGame.PriorityClass)
+            objGame.Kill()
+            objGame.WaitForExit()
+            Run(Sub(f)
+                    GJ_PSSG_Utility.My.MySettings.Default.ImportPlayGame = True
+                    f.btnExtract.PerformClick()
+                    f.btnImport.PerformClick()
+                    GJ_PSSG_Utility.My.MySettings.Default.ImportPlayGame = False
+                End Sub)
+            Assert.Single(Process.GetProcessesByName("GRID"))
         Finally
             For Each objGame As Process In Process.GetProcessesByName("GRID")
                 objGame.Kill()
