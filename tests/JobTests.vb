@@ -86,34 +86,33 @@ Public Class JobTests
 
     <Fact>
     Public Sub Job05_ImportOfALargerTextureGivesAFileThatOpensAgain()
-        Dim strFile As String = CopyOf("grid.pssg")
-        Dim strDDS As String = Path.Combine(FilesFolder(strFile), "car_body.dds")
-        Open(strFile)
-        Run(Sub(f) f.btnExtract.PerformClick())
-        Dim bytLarger As Byte() = File.ReadAllBytes(strDDS).Take(128).Concat(Enumerable.Range(0, 2048).Select(Function(i) CByte(i Mod 251))).ToArray()
-        File.WriteAllBytes(strDDS, bytLarger)
-        Assert.Equal({"PSSG File has been updated."}, Run(Sub(f) f.btnImport.PerformClick()))
-        Assert.Empty(Open(strFile))
-        File.Delete(strDDS)
-        Run(Sub(f) f.btnExtract.PerformClick())
-        Assert.Equal(bytLarger.Skip(128), File.ReadAllBytes(strDDS).Skip(128))
+        Dim bytLarger As Byte() = Enumerable.Range(0, 2048).Select(Function(i) CByte(i Mod 251)).ToArray()
+        Assert.Equal(bytLarger, ImportAndExtractAgain(CopyOf("grid.pssg"), bytLarger))
     End Sub
 
     <Fact>
     Public Sub Job05_ImportOfASmallerTextureKeepsTheOriginalSizeZeroPadded()
         Dim strFile As String = CopyOf("grid.pssg")
-        Dim strDDS As String = Path.Combine(FilesFolder(strFile), "car_body.dds")
-        Open(strFile)
-        Run(Sub(f) f.btnExtract.PerformClick())
-        Dim bytSmaller As Byte() = File.ReadAllBytes(strDDS).Take(128).Concat(Enumerable.Repeat(CByte(&H5A), 512)).ToArray()
-        File.WriteAllBytes(strDDS, bytSmaller)
-        Run(Sub(f) f.btnImport.PerformClick())
+        Dim bytSmaller As Byte() = Enumerable.Repeat(CByte(&H5A), 512).ToArray()
+        Assert.Equal(bytSmaller.Concat(New Byte(511) {}), ImportAndExtractAgain(strFile, bytSmaller))
         Assert.Equal(New FileInfo(Path.Combine(DataFolder, "grid.pssg")).Length, New FileInfo(strFile).Length)
-        Open(strFile)
+    End Sub
+
+    ''' <summary>
+    ''' Extracts the file, puts p_bytData after the header of car_body.dds, imports, opens the file
+    ''' again and extracts it again; returns the data of car_body.dds then.
+    ''' </summary>
+    Private Function ImportAndExtractAgain(ByVal p_strFile As String, ByVal p_bytData As Byte()) As Byte()
+        Dim strDDS As String = Path.Combine(FilesFolder(p_strFile), "car_body.dds")
+        Open(p_strFile)
+        Run(Sub(f) f.btnExtract.PerformClick())
+        File.WriteAllBytes(strDDS, File.ReadAllBytes(strDDS).Take(128).Concat(p_bytData).ToArray())
+        Assert.Equal({"PSSG File has been updated."}, Run(Sub(f) f.btnImport.PerformClick()))
+        Assert.Empty(Open(p_strFile))
         File.Delete(strDDS)
         Run(Sub(f) f.btnExtract.PerformClick())
-        Assert.Equal(bytSmaller.Skip(128).Concat(New Byte(511) {}), File.ReadAllBytes(strDDS).Skip(128))
-    End Sub
+        Return File.ReadAllBytes(strDDS).Skip(128).ToArray()
+    End Function
 
     <Fact>
     Public Sub Job06_RestoreCopiesTheOriginalBack()
