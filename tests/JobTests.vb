@@ -159,13 +159,35 @@ Public Class JobTests
 
     <Fact>
     Public Sub Job09_ViewFilesHandsTheFolderOnOnceExtracted()
-        Open(CopyOf("grid.pssg"))
+        Dim strFile As String = CopyOf("grid.pssg")
+        Open(strFile)
         Assert.Equal({"Unable to find the PSSG Files Folder, have you Extracted?"}, Run(Sub(f) f.btnPSSGFilesFolder.PerformClick()))
-        Assert.Empty(Run(Sub(f)
-                             f.btnExtract.PerformClick()
-                             f.btnPSSGFilesFolder.PerformClick()
-                         End Sub).Skip(1))
+        Run(Sub(f) f.btnExtract.PerformClick())
+        Assert.Equal(FilesFolder(strFile) & "/", OpenerSaw(Sub(f) f.btnPSSGFilesFolder.PerformClick()))
     End Sub
+
+    ''' <summary>
+    ''' Runs p_objStep with an xdg-open of the test's own first on PATH; returns what that was asked
+    ''' to open, or Nothing when it was not started within ten seconds.
+    ''' </summary>
+    Private Function OpenerSaw(ByVal p_objStep As Action(Of frmMain)) As String
+        Dim strFolder As String = NewFolder()
+        Dim strSeen As String = Path.Combine(strFolder, "seen")
+        Dim strPath As String = Environment.GetEnvironmentVariable("PATH")
+        File.WriteAllText(Path.Combine(strFolder, "xdg-open"), String.Format("#!/bin/sh{0}printf '%s' ""$*"" > '{1}.part' && mv '{1}.part' '{1}'{0}", vbLf, strSeen))
+        Process.Start("chmod", "+x " & Path.Combine(strFolder, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", strFolder & ":" & strPath)
+        Try
+            Run(p_objStep)
+            For intTry As Integer = 1 To 200
+                If File.Exists(strSeen) Then Return File.ReadAllText(strSeen)
+                Threading.Thread.Sleep(50)
+            Next
+            Return Nothing
+        Finally
+            Environment.SetEnvironmentVariable("PATH", strPath)
+        End Try
+    End Function
 
     <Fact>
     Public Sub Job10_PlayGameStartsTheGameOrRaisesTheRunningOne()
@@ -259,6 +281,11 @@ Public Class JobTests
                 frmAb.btnOK.PerformClick()
             End Sub)
         Assert.Equal("PSSG Utility Version 1.0.0.0", strTitle)
+    End Sub
+
+    <Fact>
+    Public Sub Job14_TheLinkHandsTheAddressToTheBrowser()
+        Assert.Equal("http://www.velvolin.example", OpenerSaw(Sub(f) GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.lnkVelvoLin, {New LinkLabelLinkClickedEventArgs(f.lnkVelvoLin.Links(0))})))
     End Sub
 
     <Fact>
