@@ -371,7 +371,7 @@ Public Class clsPSSGFile
                 If (l_objStructure.Heading.ToLower = "textureimageblockdata" Or l_objStructure.Heading.ToLower = "datablockdata" Or l_objStructure.Heading.ToLower = "shaderinput" Or l_objStructure.Heading.ToLower = "indexsourcedata" Or l_objStructure.Heading.ToLower = "transform" Or l_objStructure.Heading.ToLower = "boundingbox") And l_objStructureValue.Name.ToLower = "value" Then
                     l_intSubValue = l_intSubValue - 4  'Remove ID from Value
                     If l_intByteCount + l_intSubValue > m_bytPSSGFileData.Length Then
-                        l_intSubValue = (m_bytPSSGFileData.Length - l_intByteCount - 1)
+                        l_intSubValue = (m_bytPSSGFileData.Length - l_intByteCount)
                     End If
                 End If
                 'Temp

@@ -41,6 +41,11 @@ Public Class JobTests
         Dim strDamaged As String = CopyOf("grid.pssg")
         File.WriteAllBytes(strDamaged, File.ReadAllBytes(strDamaged).Take(300).ToArray())
         Assert.Equal({"Unable to read this PSSG file."}, Open(strDamaged))
+        Dim strCut As String = CopyOf("grid.pssg")
+        ' The last texture's data runs 8 bytes past the end of the file.
+        File.WriteAllBytes(strCut, File.ReadAllBytes(strCut).Reverse().Skip(8).Reverse().ToArray())
+        Assert.Empty(Open(strCut))
+        Run(Sub(f) Assert.Equal(2, f.lstTextureList.Items.Count))
     End Sub
 
     <Fact>
