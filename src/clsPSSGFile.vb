@@ -124,14 +124,14 @@ Public Class clsPSSGFile
         End Property
         ''' <summary>
         ''' Keys sub-headings by the decimal text of ID. On a duplicate, the passed object's own ID
-        ''' is raised by 1000 before it is added, so a caller that reads ID afterwards sees the new
-        ''' value. If ID + 1000 is also taken, Add throws.
+        ''' is raised by 1000 until it is free before it is added, so a caller that reads ID
+        ''' afterwards sees the new value.
         ''' </summary>
         Public Function AddSubHeading(ByVal p_objSubHeading As clsDataStructure)
-            If m_colSubHeadings.Contains(p_objSubHeading.ID) Then
+            Do While m_colSubHeadings.Contains(p_objSubHeading.ID)
                 Debug.Print("Duplicate ID Found: " & p_objSubHeading.ID & " - " & p_objSubHeading.Heading)
                 p_objSubHeading.ID += 1000
-            End If
+            Loop
             m_colSubHeadings.Add(p_objSubHeading, p_objSubHeading.ID)
 
             Return True
@@ -420,7 +420,7 @@ Public Class clsPSSGFile
                         l_intByteCount = l_intByteCount + l_intSubValue
                     Next
                     ' Children are keyed by ID text. A second child with the same ID is stored
-                    ' under ID + 1000. A third one makes Collection.Add raise an error.
+                    ' under ID + 1000, a third under ID + 2000, and so on.
                     l_objStructure.AddSubHeading(l_objSubStructure)
                 End While
                 g_colData.Add(l_objStructure)

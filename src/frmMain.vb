@@ -205,9 +205,9 @@ Public Class frmMain
                     Continue For
                 End If
                 Dim intID As Integer = objSubHeader.ID
-                If intID > 1000 Then
+                Do While intID > 1000
                     intID = intID - 1000
-                End If
+                Loop
 
                 bytData = BitConverter.GetBytes(intID)
                 Array.Reverse(bytData)

@@ -87,6 +87,15 @@ Public Class JobTests
         Run(Sub(f) f.btnExtract.PerformClick())
         Assert.Equal({"PSSG File has been updated."}, Run(Sub(f) f.btnImport.PerformClick()))
         Assert.Equal(File.ReadAllBytes(Path.Combine(DataFolder, "grid.pssg")), File.ReadAllBytes(strFile))
+        ' Height and depth take the width's ID, 30, in the headings and in each texture's children.
+        Dim strSameIDs As String = CopyOf("grid.pssg")
+        Dim strHex As String = BitConverter.ToString(File.ReadAllBytes(strSameIDs)).Replace("00-00-00-1F-00-00-00-0", "00-00-00-1E-00-00-00-0").Replace("00-00-00-20-00-00-00-0", "00-00-00-1E-00-00-00-0")
+        Dim bytSameIDs As Byte() = strHex.Split("-"c).Select(Function(h) Convert.ToByte(h, 16)).ToArray()
+        File.WriteAllBytes(strSameIDs, bytSameIDs)
+        Assert.Empty(Open(strSameIDs))
+        Run(Sub(f) f.btnExtract.PerformClick())
+        Assert.Equal({"PSSG File has been updated."}, Run(Sub(f) f.btnImport.PerformClick()))
+        Assert.Equal(bytSameIDs, File.ReadAllBytes(strSameIDs))
     End Sub
 
     <Fact>
