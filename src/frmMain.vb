@@ -119,6 +119,10 @@ Public Class frmMain
         Dim bytBack(), bytAll() As Byte
 
         bytBack = Nothing
+        If My.Computer.FileSystem.DirectoryExists(GetPSSGFilesFolderPath) = False Then
+            MsgBox("Unable to find the PSSG Files Folder, have you Extracted?", MsgBoxStyle.Exclamation)
+            Return False
+        End If
         'Get size of new PSSG File
         For Each strPath In My.Computer.FileSystem.GetFiles(GetPSSGFilesFolderPath())
             Dim objFileInfo As IO.FileInfo

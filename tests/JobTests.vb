@@ -84,6 +84,7 @@ Public Class JobTests
     Public Sub Job05_ImportOfTheUnchangedFilesGivesTheSameFile()
         Dim strFile As String = CopyOf("grid.pssg")
         Open(strFile)
+        Assert.Equal({"Unable to find the PSSG Files Folder, have you Extracted?"}, Run(Sub(f) f.btnImport.PerformClick()))
         Run(Sub(f) f.btnExtract.PerformClick())
         Assert.Equal({"PSSG File has been updated."}, Run(Sub(f) f.btnImport.PerformClick()))
         Assert.Equal(File.ReadAllBytes(Path.Combine(DataFolder, "grid.pssg")), File.ReadAllBytes(strFile))
