@@ -516,9 +516,9 @@ Public Class clsPSSGFile
                             End If
                         Next
                     End If
-                    ' Removes the value by position and reinserts it after position - 1. This
-                    ' keeps the record's value order the same as the format's, which is the order
-                    ' ReadPSSGData added them in.
+                    ' Removes the value by position and reinserts it after position - 1, or first
+                    ' for position 1. This keeps the record's value order the same as the format's,
+                    ' which is the order ReadPSSGData added them in.
                     l_objStructure2.Values.Remove(l_intSubPartIndex)
                     If l_objStructure3.OutputType = clsDataStructure.enmOutputTypes.eOT_Integer Then
                         ' Which GetBytes overload runs depends on the runtime type of p_objValue.
@@ -531,7 +531,11 @@ Public Class clsPSSGFile
                     ElseIf l_objStructure3.OutputType = clsDataStructure.enmOutputTypes.eOT_Bytes Then
                         l_bytTemp = CType(p_objValue, Byte())
                     End If
-                    l_objStructure2.Values.Add(l_bytTemp, p_strSubSectionPart, , l_intSubPartIndex - 1)
+                    If l_intSubPartIndex = 1 Then
+                        l_objStructure2.Values.Add(l_bytTemp, p_strSubSectionPart, 1)
+                    Else
+                        l_objStructure2.Values.Add(l_bytTemp, p_strSubSectionPart, , l_intSubPartIndex - 1)
+                    End If
                     Return True
 
                 End If
