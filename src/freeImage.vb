@@ -87,7 +87,7 @@ Public Class freeImage
         ''' </summary>
         FIF_IFF = 5
         FIF_XBM = 22
-        FIF_XPM = 2
+        FIF_XPM = 23
     End Enum
 
     ''' <summary>
@@ -98,6 +98,10 @@ Public Class freeImage
     ''' IntPtr.Zero for images loaded from a file; Dispose closes the stream only when it is set.
     ''' </summary>
     Private cIPrStream As IntPtr
+    ''' <summary>
+    ''' The unmanaged copy of the encoded image that fromBitmap's stream reads; Dispose frees it.
+    ''' </summary>
+    Private cIPrBuffer As IntPtr
 
     Public ReadOnly Property width() As UInteger
         Get
@@ -117,9 +121,12 @@ Public Class freeImage
     ''' </summary>
     Public Sub Dispose() Implements System.IDisposable.Dispose
         FreeImage_Unload(cFIBImage)
+        cFIBImage = IntPtr.Zero
 
         If Not cIPrStream.Equals(IntPtr.Zero) Then
             FreeImage_CloseMemory(cIPrStream)
+            System.Runtime.InteropServices.Marshal.FreeHGlobal(cIPrBuffer)
+            cIPrStream = IntPtr.Zero
         End If
     End Sub
     ''' <summary>
@@ -134,26 +141,30 @@ Public Class freeImage
             Bitmap1 = New Bitmap(Convert.ToInt32(FreeImage_GetWidth(cFIBImage)), _
                                  Convert.ToInt32(FreeImage_GetHeight(cFIBImage)))
 
-            Dim g As Graphics = Graphics.FromImage(Bitmap1)
+            Using g As Graphics = Graphics.FromImage(Bitmap1)
 
-            Dim hdc As IntPtr = g.GetHdc()
+                Dim hdc As IntPtr = g.GetHdc()
 
-            ' GDI reads the row order from the DIB header, so bottom-up FreeImage rows come out
-            ' upright.
-            Dim i As Integer = SetDIBitsToDevice(hdc, _
-                                                 0, _
-                                                 0, _
-                                                 Bitmap1.Width, _
-                                                 Bitmap1.Height, _
-                                                 0, _
-                                                 0, _
-                                                 0, _
-                                                 Bitmap1.Height, _
-                                                 FreeImage_GetBits(cFIBImage), _
-                                                 FreeImage_GetInfo(cFIBImage), _
-                                                 DIB_RGB_COLORS)
-            ' The Graphics object cannot be used for drawing while its HDC is held.
-            g.ReleaseHdc(hdc)
+                Try
+                    ' GDI reads the row order from the DIB header, so bottom-up FreeImage rows come
+                    ' out upright.
+                    Dim i As Integer = SetDIBitsToDevice(hdc, _
+                                                         0, _
+                                                         0, _
+                                                         Bitmap1.Width, _
+                                                         Bitmap1.Height, _
+                                                         0, _
+                                                         0, _
+                                                         0, _
+                                                         Bitmap1.Height, _
+                                                         FreeImage_GetBits(cFIBImage), _
+                                                         FreeImage_GetInfo(cFIBImage), _
+                                                         DIB_RGB_COLORS)
+                Finally
+                    ' The Graphics object cannot be used for drawing while its HDC is held.
+                    g.ReleaseHdc(hdc)
+                End Try
+            End Using
             Return Bitmap1
 
         Catch ex As Exception
@@ -168,7 +179,7 @@ Public Class freeImage
         Select Case lFormat
             Case "bmp"
                 Return FIF.FIF_BMP
-            Case "jpg"
+            Case "jpeg"
                 Return FIF.FIF_JPEG
             Case Else
                 Return FIF.FIF_UNKNOWN
@@ -226,6 +237,7 @@ Public Class freeImage
         Dim lOutput As New freeImage
         ' Kept so Dispose can close the stream.
         lOutput.cIPrStream = lIPRStream
+        lOutput.cIPrBuffer = lBytePtr
         lOutput.cFIBImage = lDIB
 
         Return lOutput

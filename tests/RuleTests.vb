@@ -1,4 +1,6 @@
-''' <summary>The rules under the jobs: the byte order helpers and where the game folders come from.</summary>
+Imports System.Drawing
+
+''' <summary>The rules under the jobs: the byte order helpers, where the game folders come from and FreeImage's formats.</summary>
 Public Class RuleTests
 
     <Fact>
@@ -26,5 +28,12 @@ Public Class RuleTests
             Microsoft.Win32.Registry.SetValue(strSecondKey, "InstallLocation", "")
             GJ_PSSG_Utility.My.MySettings.Default.GridGamePath = strStored
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub FreeImageTakesAJpegBitmap()
+        Using bmpSource As New Bitmap(8, 4), objImage As freeImage = freeImage.fromBitmap(bmpSource, Imaging.ImageFormat.Jpeg)
+            Assert.Equal(8UI, objImage.width)
+        End Using
     End Sub
 End Class
