@@ -189,7 +189,7 @@ Public Class clsDDSFile
         End Get
         Set(ByVal Value As String)
             If Value Is Nothing = True Then
-                m_bytdwFourCC = System.Text.Encoding.ASCII.GetBytes("dxt5")
+                m_bytdwFourCC = System.Text.Encoding.ASCII.GetBytes("DXT5")
             Else
                 m_bytdwFourCC = System.Text.Encoding.ASCII.GetBytes(Value.ToUpper)
             End If

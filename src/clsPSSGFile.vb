@@ -428,6 +428,7 @@ Public Class clsPSSGFile
 
         End While
 
+        Return True
     End Function
     ''' <summary>
     ''' p_intIndex is 1-based and counts only records whose heading matches p_strSection.

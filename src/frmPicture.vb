@@ -17,5 +17,6 @@ Public Class frmPicture
         Me.Text = Me.Text + My.Computer.FileSystem.GetFileInfo(p_strFile).Name
 
         Me.Show()
+        Return True
     End Function
 End Class

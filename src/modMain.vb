@@ -130,5 +130,7 @@ Module modMain
             My.Settings.DirtGamePath = GetRegistryKeyValue("HKEY_LOCAL_MACHINE\Software\Microsoft\Windows\CurrentVersion\Uninstall\{57B89E30-0BBA-4F20-9F2C-8E8CDE1CEDB6}", "InstallLocation", "")
             My.Settings.Save()
         End If
+        blnFound = My.Settings.GridGamePath <> "" Or My.Settings.DirtGamePath <> ""
+        Return blnFound
     End Function
 End Module
