@@ -39,7 +39,7 @@ Public Class frmMain
             txtPath.Text = "D:\Personal\Programs\ELNEVEX PSSG Utility\ELNEVEX PSSG Utility\bin\Debug\Dirt\n12_tex_high_00.pssg"
             txtPath.Text = "C:\Program Files\Codemasters\GRID\cars\350\livery_00\textures_high\350_tex_high_00.pssg"
         End If
-        If txtPath.Text <> "" Then
+        If My.Computer.FileSystem.FileExists(txtPath.Text) Then
             Call ReadPSSGFile(txtPath.Text)
         End If
 
