@@ -82,11 +82,11 @@ Public Class clsPSSGFile
                 m_colValues = value
             End Set
         End Property
-        Public Property DataType() As enmOutputTypes
+        Public Property DataType() As enmDataTypes
             Get
                 Return m_enmDataType
             End Get
-            Set(ByVal value As enmOutputTypes)
+            Set(ByVal value As enmDataTypes)
                 m_enmDataType = value
             End Set
         End Property
