@@ -229,10 +229,10 @@ Public Class clsPSSGFile
     Public Function ReadPSSGData() As Boolean
         Dim l_bytCount(3) As Byte, l_bytID(3) As Byte, l_intHeading As Integer
         Dim l_bytHeading() As Byte, l_bytTemp(3) As Byte, l_intSubHeading As Integer, l_bytTemp2(3) As Byte
-        Dim l_bytHeading2() As Byte, l_intDataSize As Integer, l_intLargeDataSize As Integer
-        Dim l_intTextureDataSize As Integer, l_bytData() As Byte
-        Dim l_bytSubCount(3) As Byte, l_intSubCount As Integer, l_bytSubID(3) As Byte, l_intSubID As Integer, l_intSection As Integer, l_objStructure As clsDataStructure, l_objStructure2 As clsDataStructure, l_objStructureValue As clsDataStructure
-        Dim l_intByteCount As Integer, l_bytSize(3) As Byte, l_intSubValue As Integer = 0, l_colSubData As Collection, l_objBiggerStructure As clsDataStructure, l_intHeadingStart As Integer
+        Dim l_bytHeading2() As Byte, l_intDataSize As Integer
+        Dim l_bytData() As Byte
+        Dim l_intSection As Integer, l_objStructure As clsDataStructure, l_objStructure2 As clsDataStructure, l_objStructureValue As clsDataStructure
+        Dim l_intByteCount As Integer, l_bytSize(3) As Byte, l_intSubValue As Integer = 0, l_objBiggerStructure As clsDataStructure, l_intHeadingStart As Integer
         Dim l_objStruct As clsDataStructure, l_objSubStructure As clsDataStructure
 
         g_colHeader = New Collection
@@ -481,7 +481,7 @@ Public Class clsPSSGFile
     Public Function SetValueFromCollection(ByVal p_intIndex As Integer, ByVal p_strSection As String, ByVal p_strSubSection As String, ByVal p_strSubSectionPart As String, ByVal p_objValue As Object) As Boolean
         Dim l_objStructure As clsDataStructure, l_objStructure2 As clsDataStructure, l_objStructure3 As clsDataStructure, l_objStructure4 As clsDataStructure
         Dim l_intCount As Integer, l_colSubSections As Collection, l_intSearchID As Integer, l_intSubPartIndex As Integer
-        Dim l_objSubPart As clsDataStructure, l_bytTemp() As Byte, l_intLoop As Integer, l_intCount2 As Integer
+        Dim l_objSubPart As clsDataStructure, l_bytTemp() As Byte, l_intLoop As Integer
 
         For Each l_objStructure In g_colData
             If l_objStructure.Heading.ToLower = p_strSection Then

@@ -170,7 +170,6 @@ Public Class clsPSSGFormat
     ''' Value sized by Size.
     ''' </summary>
     Public Function SetupTexture()
-        Dim objDataStructure As New clsPSSGFile.clsDataStructure
         '<textureheader>
         '	<tag id="22927" size="92">
         '		<width />

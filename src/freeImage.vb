@@ -148,18 +148,18 @@ Public Class freeImage
                 Try
                     ' GDI reads the row order from the DIB header, so bottom-up FreeImage rows come
                     ' out upright.
-                    Dim i As Integer = SetDIBitsToDevice(hdc, _
-                                                         0, _
-                                                         0, _
-                                                         Bitmap1.Width, _
-                                                         Bitmap1.Height, _
-                                                         0, _
-                                                         0, _
-                                                         0, _
-                                                         Bitmap1.Height, _
-                                                         FreeImage_GetBits(cFIBImage), _
-                                                         FreeImage_GetInfo(cFIBImage), _
-                                                         DIB_RGB_COLORS)
+                    SetDIBitsToDevice(hdc, _
+                                      0, _
+                                      0, _
+                                      Bitmap1.Width, _
+                                      Bitmap1.Height, _
+                                      0, _
+                                      0, _
+                                      0, _
+                                      Bitmap1.Height, _
+                                      FreeImage_GetBits(cFIBImage), _
+                                      FreeImage_GetInfo(cFIBImage), _
+                                      DIB_RGB_COLORS)
                 Finally
                     ' The Graphics object cannot be used for drawing while its HDC is held.
                     g.ReleaseHdc(hdc)

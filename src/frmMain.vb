@@ -59,7 +59,7 @@ Public Class frmMain
         Dim objData As clsPSSGFile.clsDataStructure
         Dim bytData As Byte()
         Dim bytDDSData As Byte()
-        Dim bytHeader(127) As Byte
+        Dim bytHeader As Byte()
         Dim objDDS As New clsDDSFile
         Dim objPSSG As New clsPSSGFile
         Dim strPath As String
@@ -104,18 +104,15 @@ Public Class frmMain
             Return False
         End If
 
-        Dim objNewFiles As System.Collections.ObjectModel.ReadOnlyCollection(Of String)
         Dim intNewDataSize As Integer = 0
         Dim strPath As String
-        Dim objEntry As clsPSSGFile.clsDataStructure
         Dim objPSSG As New clsPSSGFile
         Dim lngTotalSize As Integer
         Dim objData As clsPSSGFile.clsDataStructure
-        Dim objFormat, objHeader, objHeadingfile, objFormat2 As clsPSSGFile.clsDataStructure
+        Dim objFormat, objHeader, objFormat2 As clsPSSGFile.clsDataStructure
         Dim objSubHeader As clsPSSGFile.clsDataStructure
         Dim bytData As Byte()
         Dim bytData2 As Byte()
-        Dim bytDDSData As Byte()
         Dim bytBack(), bytAll() As Byte
 
         bytBack = Nothing

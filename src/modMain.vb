@@ -17,8 +17,6 @@ Module modMain
     Public Function ConvertValueToByteArrayReversed(ByVal p_intNumber As Integer) As Byte()
         Dim bytValue() As Byte
 
-        ReDim bytValue(3)
-
         bytValue = System.BitConverter.GetBytes(p_intNumber)
         Array.Reverse(bytValue, 0, 4)
 
