@@ -13,7 +13,7 @@ Public Class frmMain
     Private Const SW_RESTORE As Integer = 9
     Private Const SW_SHOWDEFAULT As Integer = 10
 
-    Private g_bytDDSFile As Byte()
+    Private m_bytDDSFile As Byte()
     Private Enum enmTabs
         Welcome
         Information
@@ -107,9 +107,9 @@ Public Class frmMain
         Dim intNewDataSize As Integer = 0
         Dim strPath As String
         Dim objPSSG As New clsPSSGFile
-        Dim lngTotalSize As Integer
+        Dim intTotalSize As Integer
         Dim objData As clsPSSGFile.clsDataStructure
-        Dim objFormat, objHeader, objFormat2 As clsPSSGFile.clsDataStructure
+        Dim objSection, objHeader, objSubSection As clsPSSGFile.clsDataStructure
         Dim objSubHeader As clsPSSGFile.clsDataStructure
         Dim bytData As Byte()
         Dim bytData2 As Byte()
@@ -125,26 +125,26 @@ Public Class frmMain
             Dim objFileInfo As IO.FileInfo
             objFileInfo = My.Computer.FileSystem.GetFileInfo(strPath)
             If objFileInfo.Extension.ToLower = ".dds" Then
-                lngTotalSize = lngTotalSize + objFileInfo.Length
+                intTotalSize = intTotalSize + objFileInfo.Length
             End If
         Next
-        lngTotalSize = lngTotalSize + 10000000
-        ReDim bytAll(lngTotalSize)
+        intTotalSize = intTotalSize + 10000000
+        ReDim bytAll(intTotalSize)
 
         For Each objData In g_colData
             If objData.Heading.ToLower = "texture" Then
                 intNewDataSize += 1
                 strPath = RenameExtension(objPSSG.GetValueFromCollection(intNewDataSize, "texture", "ef", "value"), "dds")
-                g_bytDDSFile = My.Computer.FileSystem.ReadAllBytes(GetPSSGFilesFolderPath() & strPath)
+                m_bytDDSFile = My.Computer.FileSystem.ReadAllBytes(GetPSSGFilesFolderPath() & strPath)
                 Dim intOrigSize As Integer = objPSSG.GetValueFromCollection(intNewDataSize, "textureimageblock", "size", "value")
-                If g_bytDDSFile.Length - 128 > intOrigSize Then
-                    intOrigSize = g_bytDDSFile.Length - 128
+                If m_bytDDSFile.Length - 128 > intOrigSize Then
+                    intOrigSize = m_bytDDSFile.Length - 128
                     ReDim bytBack(intOrigSize - 1)
                 Else
                     ReDim bytBack(intOrigSize - 1)
                 End If
 
-                Array.Copy(g_bytDDSFile, 128, bytBack, 0, g_bytDDSFile.Length - 128)
+                Array.Copy(m_bytDDSFile, 128, bytBack, 0, m_bytDDSFile.Length - 128)
 
                 objPSSG.SetValueFromCollection(intNewDataSize, "textureimageblock", "size", "value", intOrigSize)
                 objPSSG.SetValueFromCollection(intNewDataSize, "textureimageblockdata", "", "value", bytBack)
@@ -228,26 +228,26 @@ Public Class frmMain
             Next
         Next
 
-        For Each objFormat In g_colData
-            For Each bytData2 In objFormat.Values
+        For Each objSection In g_colData
+            For Each bytData2 In objSection.Values
                 Array.Copy(bytData2, 0, bytAll, intCount, bytData2.Length)
                 intCount = intCount + bytData2.Length
             Next
 
-            If objFormat.Heading.ToLower = "texture" Then
+            If objSection.Heading.ToLower = "texture" Then
                 intNewDataSize = intCount - 8
             End If
 
-            For Each objFormat2 In objFormat.GetSubHeadingsCollection
+            For Each objSubSection In objSection.GetSubHeadingsCollection
 
-                For Each bytData2 In objFormat2.Values
+                For Each bytData2 In objSubSection.Values
                     Array.Copy(bytData2, 0, bytAll, intCount, bytData2.Length)
                     intCount = intCount + bytData2.Length
                 Next
 
             Next
 
-            If objFormat.Heading.ToLower = "textureimageblockdata" Then
+            If objSection.Heading.ToLower = "textureimageblockdata" Then
                 'Calculate the new size of the file.
                 bytData = BitConverter.GetBytes(intCount - intNewDataSize - 4)
                 Array.Reverse(bytData)
