@@ -227,12 +227,12 @@ Public Class clsPSSGFile
     End Sub
 
     Public Function ReadPSSGData() As Boolean
-        Dim l_bytCount(3) As Byte, l_bytID(3) As Byte, l_intHeading As Integer
-        Dim l_bytHeading() As Byte, l_bytTemp(3) As Byte, l_intSubHeading As Integer, l_bytTemp2(3) As Byte
+        Dim l_bytDataID(3) As Byte, l_bytID(3) As Byte, l_intHeading As Integer
+        Dim l_bytHeading() As Byte, l_bytTemp(3) As Byte, l_intSubHeadingCount As Integer, l_bytTemp2(3) As Byte
         Dim l_bytHeading2() As Byte, l_intDataSize As Integer
         Dim l_bytData() As Byte
         Dim l_intSection As Integer, l_objStructure As clsDataStructure, l_objStructure2 As clsDataStructure, l_objStructureValue As clsDataStructure
-        Dim l_intByteCount As Integer, l_bytSize(3) As Byte, l_intSubValue As Integer = 0, l_objBiggerStructure As clsDataStructure, l_intHeadingStart As Integer
+        Dim l_intByteCount As Integer, l_bytSize(3) As Byte, l_intSubValue As Integer = 0, l_objFormatStructure As clsDataStructure, l_intHeadingEnd As Integer
         Dim l_objStruct As clsDataStructure, l_objSubStructure As clsDataStructure
 
         g_colHeader = New Collection
@@ -281,16 +281,16 @@ Public Class clsPSSGFile
             l_objStructure.Heading = Text.ASCIIEncoding.ASCII.GetString(l_bytHeading)
             l_intByteCount += l_intDataSize
             Array.Copy(m_bytPSSGFileData, l_intByteCount, l_bytTemp2, 0, 4)
-            l_intSubHeading = GetValueFromByteArray(l_bytTemp2)
+            l_intSubHeadingCount = GetValueFromByteArray(l_bytTemp2)
             l_intByteCount += 4
             ' Section IDs are assigned per file, so the file's ID is copied into the matching
             ' format section. Data records are later matched to headings only by ID.
             If g_objFormat.Sections.Contains(l_objStructure.Heading.ToLower) Then
-                l_objBiggerStructure = g_objFormat.Sections(l_objStructure.Heading.ToLower)
-                l_objBiggerStructure.ID = l_objStructure.ID
+                l_objFormatStructure = g_objFormat.Sections(l_objStructure.Heading.ToLower)
+                l_objFormatStructure.ID = l_objStructure.ID
             End If
             'Sub Heading
-            For l_intSection = 1 To l_intSubHeading
+            For l_intSection = 1 To l_intSubHeadingCount
                 Array.Copy(m_bytPSSGFileData, l_intByteCount, l_bytTemp2, 0, 4)
                 l_intByteCount += 4
                 Array.Copy(m_bytPSSGFileData, l_intByteCount, l_bytTemp, 0, 4)
@@ -307,10 +307,10 @@ Public Class clsPSSGFile
                 ' must receive the ID that is actually used as the key.
                 l_objStructure.AddSubHeading(l_objStructure2)
                 If g_objFormat.Sections.Contains(l_objStructure.Heading.ToLower) Then
-                    l_objBiggerStructure = g_objFormat.Sections(l_objStructure.Heading.ToLower)
-                    If l_objBiggerStructure.GetSubHeadingsCollection.Contains(l_objStructure2.Heading.ToLower) Then
-                        l_objBiggerStructure = l_objBiggerStructure.GetSubHeadingsCollection(l_objStructure2.Heading.ToLower)
-                        l_objBiggerStructure.ID = l_objStructure2.ID
+                    l_objFormatStructure = g_objFormat.Sections(l_objStructure.Heading.ToLower)
+                    If l_objFormatStructure.GetSubHeadingsCollection.Contains(l_objStructure2.Heading.ToLower) Then
+                        l_objFormatStructure = l_objFormatStructure.GetSubHeadingsCollection(l_objStructure2.Heading.ToLower)
+                        l_objFormatStructure.ID = l_objStructure2.ID
                     End If
                 End If
             Next
@@ -326,12 +326,12 @@ Public Class clsPSSGFile
                     l_objStructure2.ID = &HEF
                 End If
                 l_objStructure.AddSubHeading(l_objStructure2)
-                l_objBiggerStructure = g_objFormat.Sections(l_objStructure.Heading.ToLower)
-                l_objBiggerStructure = l_objBiggerStructure.GetSubHeadingsCollection(l_objStructure2.Heading.ToLower)
-                l_objBiggerStructure.ID = l_objStructure2.ID
+                l_objFormatStructure = g_objFormat.Sections(l_objStructure.Heading.ToLower)
+                l_objFormatStructure = l_objFormatStructure.GetSubHeadingsCollection(l_objStructure2.Heading.ToLower)
+                l_objFormatStructure.ID = l_objStructure2.ID
             ElseIf l_objStructure.Heading.ToLower = "cubemaptexture" Then
-                l_objBiggerStructure = g_objFormat.Sections("texture")
-                For Each l_objStruct In l_objBiggerStructure.GetSubHeadingsCollection
+                l_objFormatStructure = g_objFormat.Sections("texture")
+                For Each l_objStruct In l_objFormatStructure.GetSubHeadingsCollection
                     l_objStructure2 = g_objFormat.Sections("cubemaptexture")
                     l_objStructure2 = l_objStructure2.GetSubHeadingsCollection(l_objStruct.Name.ToLower)
                     l_objStructure2.ID = l_objStruct.ID
@@ -348,19 +348,19 @@ Public Class clsPSSGFile
         While l_intByteCount < m_bytPSSGFileData.Length
 
             l_objStructure = New clsDataStructure
-            Array.Copy(m_bytPSSGFileData, l_intByteCount, l_bytCount, 0, 4)
-            l_objStructure.ID = GetValueFromByteArray(l_bytCount)
+            Array.Copy(m_bytPSSGFileData, l_intByteCount, l_bytDataID, 0, 4)
+            l_objStructure.ID = GetValueFromByteArray(l_bytDataID)
 
             ' An ID that is not in the heading table makes this lookup throw.
             l_objStructure2 = GetHeadingsCollection(CStr(l_objStructure.ID))
             l_objStructure.Heading = l_objStructure2.Heading
 
             Debug.Print(l_objStructure.ID.ToString & " " & l_objStructure.Heading)
-            l_objBiggerStructure = g_objFormat.Sections(l_objStructure2.Heading.ToLower)
+            l_objFormatStructure = g_objFormat.Sections(l_objStructure2.Heading.ToLower)
             ' Each value's length is either fixed by the format or read from an earlier value
             ' named by UseSizeFromDataValue. In the format, a size value must therefore come
             ' before the value it sizes.
-            For Each l_objStructureValue In l_objBiggerStructure.Values
+            For Each l_objStructureValue In l_objFormatStructure.Values
                 If l_objStructureValue.DataSize >= 0 Then
                     l_intSubValue = l_objStructureValue.DataSize
                 Else
@@ -381,7 +381,7 @@ Public Class clsPSSGFile
                 l_objStructure.Values.Add(l_bytData, l_objStructureValue.Name)
                 l_intByteCount = l_intByteCount + l_intSubValue
             Next
-            If l_objBiggerStructure.GetSubHeadingsCollection.Count = 0 Then
+            If l_objFormatStructure.GetSubHeadingsCollection.Count = 0 Then
                 g_colData.Add(l_objStructure)
             Else  'Get SubHeadings
                 ' The first four bytes of "size" are big-endian. They are reversed before
@@ -389,24 +389,24 @@ Public Class clsPSSGFile
                 ' bytes. The format section must define a value named "size".
                 Array.Copy(l_objStructure.Values("size"), l_bytID, 4) 'Get Length of Data
                 Array.Reverse(l_bytID)
-                l_intHeadingStart = l_intByteCount + BitConverter.ToInt32(l_bytID, 0)
+                l_intHeadingEnd = l_intByteCount + BitConverter.ToInt32(l_bytID, 0)
                 ' Reads child records until the byte position reaches the end given by "size". A
                 ' child that runs past that end is still read in full.
-                While l_intByteCount < l_intHeadingStart
+                While l_intByteCount < l_intHeadingEnd
 
                     l_objSubStructure = New clsDataStructure
-                    Array.Copy(m_bytPSSGFileData, l_intByteCount, l_bytCount, 0, 4)
-                    l_objSubStructure.ID = GetValueFromByteArray(l_bytCount)
-                    l_objBiggerStructure = g_objFormat.Sections(l_objStructure2.Heading.ToLower)
+                    Array.Copy(m_bytPSSGFileData, l_intByteCount, l_bytDataID, 0, 4)
+                    l_objSubStructure.ID = GetValueFromByteArray(l_bytDataID)
+                    l_objFormatStructure = g_objFormat.Sections(l_objStructure2.Heading.ToLower)
                     ' If no format sub-heading has this ID, the child is read using the parent
                     ' section's own value layout.
-                    For Each l_objStruct In l_objBiggerStructure.GetSubHeadingsCollection
+                    For Each l_objStruct In l_objFormatStructure.GetSubHeadingsCollection
                         If l_objStruct.ID = l_objSubStructure.ID Then
-                            l_objBiggerStructure = l_objBiggerStructure.GetSubHeadingsCollection(l_objStruct.Name.ToLower)
+                            l_objFormatStructure = l_objFormatStructure.GetSubHeadingsCollection(l_objStruct.Name.ToLower)
                             Exit For
                         End If
                     Next
-                    For Each l_objStructureValue In l_objBiggerStructure.Values
+                    For Each l_objStructureValue In l_objFormatStructure.Values
                         If l_objStructureValue.DataSize >= 0 Then
                             l_intSubValue = l_objStructureValue.DataSize
                         Else
