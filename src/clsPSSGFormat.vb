@@ -60,7 +60,7 @@ Public Class clsPSSGFormat
         SetupShaderInstance()
         SetupShaderInput()
         SetupShaderGroup()
-        SetupShaderInputDefintion()
+        SetupShaderInputDefinition()
         SetupSegmentSet()
         SetupRenderDataSource()
         SetupRenderIndexSource()
@@ -884,7 +884,7 @@ Public Class clsPSSGFormat
     ''' <summary>
     ''' Same four-field shape as shadergroup: ID, Large Size, Size, and a Value sized by "Size".
     ''' </summary>
-    Private Function SetupShaderInputDefintion() As Boolean
+    Private Function SetupShaderInputDefinition() As Boolean
 
         AddFormatItem("shaderinputdefinition", "", "ID", 4, False, clsPSSGFile.clsDataStructure.enmDataTypes.eDT_ID, _
                             clsPSSGFile.clsDataStructure.enmOutputTypes.eOT_Integer, "")

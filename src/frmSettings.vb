@@ -30,17 +30,17 @@ Public Class frmSettings
     End Sub
 
     Private Sub btnDirtBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDirtBrowse.Click
-        Dim ofbdBDAGameDialog As New FolderBrowserDialog()
+        Dim ofbdGameDialog As New FolderBrowserDialog()
 
         ' The dialog result is ignored. A cancelled dialog leaves SelectedPath empty, so nothing
         ' below runs.
-        ofbdBDAGameDialog.ShowDialog()
+        ofbdGameDialog.ShowDialog()
 
-        If ofbdBDAGameDialog.SelectedPath <> "" Then
+        If ofbdGameDialog.SelectedPath <> "" Then
             ' The folder is accepted only if dirt.exe sits directly in it. Otherwise the box keeps
             ' its previous path.
-            If My.Computer.FileSystem.FileExists(ofbdBDAGameDialog.SelectedPath + "\dirt.exe") Then
-                txtDirtPath.Text = ofbdBDAGameDialog.SelectedPath
+            If My.Computer.FileSystem.FileExists(ofbdGameDialog.SelectedPath + "\dirt.exe") Then
+                txtDirtPath.Text = ofbdGameDialog.SelectedPath
             Else
                 MsgBox("Dirt game EXE was not found in the selected folder.")
                 Exit Sub
@@ -50,15 +50,15 @@ Public Class frmSettings
     End Sub
 
     Private Sub btnGridBrowse_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGridBrowse.Click
-        Dim ofbdBDAGameDialog As New FolderBrowserDialog()
+        Dim ofbdGameDialog As New FolderBrowserDialog()
 
-        ofbdBDAGameDialog.ShowDialog()
+        ofbdGameDialog.ShowDialog()
 
-        If ofbdBDAGameDialog.SelectedPath <> "" Then
+        If ofbdGameDialog.SelectedPath <> "" Then
             ' The folder is accepted only if grid.exe sits directly in it. Otherwise the box keeps
             ' its previous path.
-            If My.Computer.FileSystem.FileExists(ofbdBDAGameDialog.SelectedPath + "\grid.exe") Then
-                txtGridPath.Text = ofbdBDAGameDialog.SelectedPath
+            If My.Computer.FileSystem.FileExists(ofbdGameDialog.SelectedPath + "\grid.exe") Then
+                txtGridPath.Text = ofbdGameDialog.SelectedPath
             Else
                 MsgBox("Grid game EXE was not found in the selected folder.")
                 Exit Sub
