@@ -251,7 +251,7 @@ Public Class clsPSSGFile
         ' Reads the count bytes in machine order, not reversed as HeaderTitleCount does, so the
         ' threshold is compared against the unreversed value. The result chooses the "EF"
         ' sub-heading ID further down.
-        If BitConverter.ToInt32(m_bytHeaderTitleCount, 0) < -301989888 Then
+        If BitConverter.ToInt32(m_bytHeaderTitleCount, 0) < &HEE000000 Then
             g_blnDirtGame = True
         Else
             g_blnDirtGame = False
