@@ -452,12 +452,10 @@ Public Class clsPSSGFile
                     Else 'Need to find the Heading ID to pull the structure from
                         l_colSubSections = l_objStructure.GetSubHeadingsCollection
                         l_intSearchID = FindID(p_strSection, p_strSubSection)
-                        l_objStructure3 = l_colSubSections(l_intSearchID.ToString)
-                        l_objStructure2 = l_objStructure3
+                        l_objStructure2 = l_colSubSections(l_intSearchID.ToString)
                         l_objStructure3 = g_objFormat.Sections(p_strSection)
                         l_objStructure4 = l_objStructure3.GetSubHeadingsCollection(p_strSubSection)
-                        l_objStructure4 = l_objStructure4.Values(p_strSubSectionPart)
-                        l_objStructure3 = l_objStructure4
+                        l_objStructure3 = l_objStructure4.Values(p_strSubSectionPart)
                     End If
                     If l_objStructure3.OutputType = clsDataStructure.enmOutputTypes.eOT_Integer Then
                         Return GetValueFromByteArray(l_objStructure2.Values(p_strSubSectionPart))
@@ -504,8 +502,7 @@ Public Class clsPSSGFile
                     Else 'Need to find the Heading ID to pull the structure from
                         l_colSubSections = l_objStructure.GetSubHeadingsCollection
                         l_intSearchID = FindID(p_strSection, p_strSubSection)
-                        l_objStructure4 = l_colSubSections(l_intSearchID.ToString)
-                        l_objStructure2 = l_objStructure4
+                        l_objStructure2 = l_colSubSections(l_intSearchID.ToString)
                         l_objStructure3 = g_objFormat.Sections(p_strSection)
                         l_objStructure4 = l_objStructure3.GetSubHeadingsCollection(p_strSubSection)
                         l_objStructure3 = l_objStructure4.Values(p_strSubSectionPart)
