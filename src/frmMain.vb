@@ -139,10 +139,8 @@ Public Class frmMain
                 Dim intOrigSize As Integer = objPSSG.GetValueFromCollection(intNewDataSize, "textureimageblock", "size", "value")
                 If m_bytDDSFile.Length - 128 > intOrigSize Then
                     intOrigSize = m_bytDDSFile.Length - 128
-                    ReDim bytBack(intOrigSize - 1)
-                Else
-                    ReDim bytBack(intOrigSize - 1)
                 End If
+                ReDim bytBack(intOrigSize - 1)
 
                 Array.Copy(m_bytDDSFile, 128, bytBack, 0, m_bytDDSFile.Length - 128)
 
